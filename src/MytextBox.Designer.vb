@@ -1,0 +1,48 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class MytextBox
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl 重写 Dispose，以清理组件列表。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Windows 窗体设计器所必需的
+    Private components As System.ComponentModel.IContainer
+
+    '注意: 以下过程是 Windows 窗体设计器所必需的
+    '可以使用 Windows 窗体设计器修改它。   
+    '不要使用代码编辑器修改它。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.NowTb = New System.Windows.Forms.TextBox
+        Me.SuspendLayout()
+        '
+        'NowTb
+        '
+        Me.NowTb.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.NowTb.Location = New System.Drawing.Point(4, 4)
+        Me.NowTb.Name = "NowTb"
+        Me.NowTb.Size = New System.Drawing.Size(100, 14)
+        Me.NowTb.TabIndex = 0
+        '
+        'MytextBox
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.NowTb)
+        Me.Name = "MytextBox"
+        Me.Size = New System.Drawing.Size(150, 77)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents NowTb As System.Windows.Forms.TextBox
+End Class

@@ -30,14 +30,8 @@ Public Class ListViewNF
     End Property
     Private Sub ListViewNF_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseClick
         Dim ht As ListViewHitTestInfo = HitTest(e.Location)
-        If ht.Item Is Nothing Then Exit Sub
-        Dim col As Integer = 0, x As Integer = ht.Item.Bounds.Left
-        For Each c As ColumnHeader In Columns
-            x += c.Width
-            If e.X < x Then Exit For
-            col += 1
-        Next
-        RaiseEvent ItemSelect(ht.Item.Index, Math.Min(col, Columns.Count - 1).ToString)
+        If ht.Item Is Nothing OrElse ht.SubItem Is Nothing Then Exit Sub
+        RaiseEvent ItemSelect(ht.Item.Index, ht.Item.SubItems.IndexOf(ht.SubItem).ToString)
     End Sub
     Public Sub SaveToCsv(ByVal tit As String)
         Dim li As New List(Of ListViewItem)

@@ -31,9 +31,9 @@ Partial Class TopMenu
         'Label1
         '
         Me.Label1.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.Label1.Location = New System.Drawing.Point(6, 0)
+        Me.Label1.Location = New System.Drawing.Point(0, 0)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(110, 30)
+        Me.Label1.Size = New System.Drawing.Size(60, 30)
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "全部"
         Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -41,9 +41,9 @@ Partial Class TopMenu
         'Label2
         '
         Me.Label2.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.Label2.Location = New System.Drawing.Point(122, 0)
+        Me.Label2.Location = New System.Drawing.Point(60, 0)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(110, 30)
+        Me.Label2.Size = New System.Drawing.Size(80, 30)
         Me.Label2.TabIndex = 1
         Me.Label2.Text = "可以注册"
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -51,9 +51,9 @@ Partial Class TopMenu
         'Label3
         '
         Me.Label3.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.Label3.Location = New System.Drawing.Point(238, 0)
+        Me.Label3.Location = New System.Drawing.Point(140, 0)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(110, 30)
+        Me.Label3.Size = New System.Drawing.Size(80, 30)
         Me.Label3.TabIndex = 2
         Me.Label3.Text = "无法注册"
         Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -61,9 +61,9 @@ Partial Class TopMenu
         'Label4
         '
         Me.Label4.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.Label4.Location = New System.Drawing.Point(354, 0)
+        Me.Label4.Location = New System.Drawing.Point(220, 0)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(80, 30)
+        Me.Label4.Size = New System.Drawing.Size(50, 30)
         Me.Label4.TabIndex = 3
         Me.Label4.Text = "保存"
         Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter

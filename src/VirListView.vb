@@ -190,6 +190,7 @@ Public Class VirListView
                 RegLi.Add(items(id))
             End If
             TopMenu1.ValLi = items.Count & "|" & NoRegLi.Count & "|" & RegLi.Count
+            ReList()
         Catch ex As Exception
 
         End Try
@@ -281,20 +282,20 @@ Public Class VirListView
                 ListViewNF1.VirtualListSize = items.Count
             Case "NoReg"
                 If SoftBuy = False Then
+                    NowAct = "All"
                     If MsgBox("非VIP用户无法查看分类列表，感谢您的支持" & vbCrLf & "是否立即升级成VIP用户", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
                         Process.Start("http://www.vipshop.example/com/action.asp?action=checkuser&userid=" & CUSER & "&password=" & CPASS & "&url=../user/Vipup.asp")
                     End If
-                    NowAct = "All"
                 Else
                     ListViewNF1.VirtualListSize = (NoRegLi.Count)
                 End If
 
             Case "Reg"
                 If SoftBuy = False Then
+                    NowAct = "All"
                     If MsgBox("非VIP用户无法查看分类列表，感谢您的支持" & vbCrLf & "是否立即升级成VIP用户", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
                         Process.Start("http://www.vipshop.example/com/action.asp?action=checkuser&userid=" & CUSER & "&password=" & CPASS & "&url=../user/Vipup.asp")
                     End If
-                    NowAct = "All"
                 Else
                     ListViewNF1.VirtualListSize = (RegLi.Count)
                 End If

@@ -109,6 +109,8 @@ Public Class ListTests
         Assert.Equal(1, v.ListViewNF1.VirtualListSize)
         ClickRow(v.ListViewNF1, 0, 130)
         Assert.Equal("b.com=2012-01-01", got)
+        v.EditListView("c.com", "3=未被注册")
+        Assert.True(WaitFor(Function() v.ListViewNF1.VirtualListSize = 2))
         Click(v.TopMenu1.Label3, 20, 10)
         Assert.Equal(0, v.ListViewNF1.VirtualListSize)
         Click(v.TopMenu1.Label1, 20, 10)

@@ -48,6 +48,15 @@ Public Class LogBoxTests
     End Sub
 
     <Fact>
+    Public Sub GetSourceGivesEmptyTextWhenTheRequestFails()
+        Dim got As String = Nothing
+        Dim gs As New Ctrls.GetSource("http://portal.example/api/none.asp")
+        AddHandler gs.MyEvents, Sub(re) got = re
+        gs.GetAll()
+        Assert.Equal("", got)
+    End Sub
+
+    <Fact>
     Public Sub RegisterGivesRegUrl()
         Dim f As Form = Host(Box)
         Click(Box.NewBtn1, 50, 25)

@@ -34,11 +34,7 @@ Public Class ListViewNF
         RaiseEvent ItemSelect(ht.Item.Index, ht.Item.SubItems.IndexOf(ht.SubItem).ToString)
     End Sub
     Public Sub SaveToCsv(ByVal tit As String)
-        Dim li As New List(Of ListViewItem)
-        For Each l As ListViewItem In Items
-            li.Add(l)
-        Next
-        Dim Save As New DoLib.Mysave(tit, li)
+        Dim Save As New DoLib.Mysave(tit, Items.Cast(Of ListViewItem).ToList)
         AddHandler Save.ReSaveStr, AddressOf SaveFile
         Save.SaveList()
     End Sub

@@ -36,6 +36,8 @@ Public Class MenuLI
             IsSel = Value
             If IsSel Then
                 PicArae = 2
+            Else
+                PicArae = 0
             End If
             DrawLabel()
         End Set
@@ -101,8 +103,10 @@ Public Class MenuLI
             ir = Len(MyLabelT) * 14
 
             g.DrawString(MyLabelT, f, sbrush, New RectangleF(ly, 0, lx - ly * 3 / 2, ly), drawFormat)
+            If Me.BackgroundImage IsNot Nothing Then Me.BackgroundImage.Dispose()
             Me.BackgroundImage = m_bmp
             g.Dispose()
+            MenuImg.Dispose() : sbrush.Dispose() : f.Dispose() : drawFormat.Dispose()
 
         Catch ex As Exception
 

@@ -57,6 +57,10 @@ Public Class ButtonTests
         Dim second As New Form With {.Name = "Second"}
         Dim m As New Ctrls.MenuLI With {._Login = True, ._ShowFrm = second}
         Dim f As Form = Host(m)
+        m._IsSel = True
+        Assert.Equal(&H606060, Px(m, m.Width - 4, m.Height \ 2))
+        m._IsSel = False
+        Assert.Equal(&HF0F0F0, Px(m, m.Width - 4, m.Height \ 2))
         Click(m, 100, 25)
         Assert.True(second.Visible)
         Assert.False(f.Visible)

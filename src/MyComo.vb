@@ -43,7 +43,8 @@ Public Class MyComo
             Return DoList
         End Get
         Set(ByVal value As String)
-            ' Setting this rebuilds the list at once, dropping all checks except the first item.
+            ' Setting this rebuilds the list at once, dropping all checks except the first item,
+            ' which becomes the selected value.
             DoList = value
             AddCom()
         End Set
@@ -76,8 +77,10 @@ Public Class MyComo
                     MoDoList.Items.Add(ItemName)
                 End If
             Next
-            ' Checks the first item by default. On an empty list the error is caught and ignored.
+            ' Checks and selects the first item by default. On an empty list the error is caught and
+            ' ignored.
             MoDoList.SetItemChecked(0, True)
+            MoDoList_SelectedIndexChanged(MoDoList, EventArgs.Empty)
         Catch ex As Exception
 
         End Try
@@ -92,8 +95,8 @@ Public Class MyComo
 
     '列表值选中事件
     Private Sub MoDoList_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MoDoList.SelectedIndexChanged
-        ' The result is rebuilt from every checked item, each cut to 8 characters and prefixed
-        ' with a comma. With .COM and .NET checked it is ",.COM,.NET", unlike the initial ".COM".
+        ' The result is rebuilt from every checked item, each cut to 8 characters and joined by
+        ' commas. With .COM and .NET checked it is ".COM,.NET", and with .COM alone ".COM".
         ThisDoList = ""
         NowDoList = ""
         On Error Resume Next
@@ -103,6 +106,7 @@ Public Class MyComo
             NowDoList &= "," & Trim(Strings.Left(CType(MoDoList.CheckedItems.Item(forItem).ToString, String), 8))
             forItem += 1
         Loop
+        NowDoList = Mid(NowDoList, 2)
         Label1.Text = NowDoList
         Me.ThisDoList = NowDoList
     End Sub

@@ -47,7 +47,9 @@ Public Class TextTests
         Dim r As Rectangle = c.MoDoList.GetItemRectangle(1)
         Click(c.MoDoList, r.Left + 30, r.Top + r.Height \ 2)
         Assert.True(c.MoDoList.GetItemChecked(1))
-        Assert.Equal(",.COM,.NET", c._selDo)
+        Assert.Equal(".COM,.NET", c._selDo)
+        c._CmList = "ORG,NET"
+        Assert.Equal({".ORG", ".ORG"}, {c._selDo, c.Label1.Text})
         f.Close()
     End Sub
 

@@ -89,17 +89,25 @@ Public Class CmLi
                 bIco = My.Resources.Check
             End If
             If IsSel Then
-                gp.FillRectangle(New SolidBrush(Color.FromArgb(255, 255, 255)), 0, 0, MaxLocX, MaxLocY)
-                gp.DrawRectangle(New Pen(Color.FromArgb(219, 219, 219)), 0, 0, MaxLocX, MaxLocY)
+                Using b As New SolidBrush(Color.FromArgb(255, 255, 255)), p As New Pen(Color.FromArgb(219, 219, 219))
+                    gp.FillRectangle(b, 0, 0, MaxLocX, MaxLocY)
+                    gp.DrawRectangle(p, 0, 0, MaxLocX - 1, MaxLocY - 1)
+                End Using
             Else
                 Select Case MouseEvt
                     Case 0
-                        gp.FillRectangle(New SolidBrush(Color.FromArgb(255, 255, 255)), 0, 0, MaxLocX, MaxLocY)
-                        gp.DrawLine(New Pen(Color.FromArgb(219, 219, 219)), 0, 0, MaxLocX, 0)
+                        Using b As New SolidBrush(Color.FromArgb(255, 255, 255)), p As New Pen(Color.FromArgb(219, 219, 219))
+                            gp.FillRectangle(b, 0, 0, MaxLocX, MaxLocY)
+                            gp.DrawLine(p, 0, 0, MaxLocX, 0)
+                        End Using
                     Case 1
-                        gp.FillRectangle(New SolidBrush(Color.FromArgb(178, 197, 216)), 0, 0, MaxLocX, MaxLocY)
+                        Using b As New SolidBrush(Color.FromArgb(178, 197, 216))
+                            gp.FillRectangle(b, 0, 0, MaxLocX, MaxLocY)
+                        End Using
                     Case 2
-                        gp.FillRectangle(New SolidBrush(Color.FromArgb(163, 172, 255)), 0, 0, MaxLocX, MaxLocY)
+                        Using b As New SolidBrush(Color.FromArgb(163, 172, 255))
+                            gp.FillRectangle(b, 0, 0, MaxLocX, MaxLocY)
+                        End Using
                 End Select
             End If
             Dim w As Integer = bIco.Width, h As Integer = bIco.Height
@@ -125,7 +133,7 @@ Public Class CmLi
             Dim sb As New SolidBrush(Color.Black)
 
             Dim myFt As Font
-            myFt = New Font(Me.Font.Style, 8)
+            myFt = New Font(Me.Font.FontFamily, 8, Me.Font.Style)
             Dim strFormat As New StringFormat()
             strFormat.Alignment = StringAlignment.Center
             strFormat.LineAlignment = StringAlignment.Center
@@ -136,6 +144,8 @@ Public Class CmLi
             ' The text box starts at 18+(H-24) and is W-H wide. For 150x30 that gives left 24 and
             ' width 120.
             gp.DrawString(MyLabelT, myFt, sb, New RectangleF(18 + (MaxLocY - 24), 2, MaxLocX - MaxLocY, MaxLocY), strFormat)
+            sb.Dispose() : myFt.Dispose() : strFormat.Dispose() : gp.Dispose()
+            If Me.BackgroundImage IsNot Nothing Then Me.BackgroundImage.Dispose()
             Me.BackgroundImage = bitmap
         Catch ex As Exception
         End Try

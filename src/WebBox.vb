@@ -64,7 +64,9 @@ Public Class WebBox
         MyBase.WndProc(m)
         If (m.Msg = 15) Then
             Dim g As Graphics = Graphics.FromHwnd(Me.Handle)
-            g.DrawRectangle(New Pen(BorderColor, 1), Me.ClientRectangle.Left, Me.ClientRectangle.Top, Me.Width - 1, Me.Height - 1)
+            Using p As New Pen(BorderColor, 1)
+                g.DrawRectangle(p, Me.ClientRectangle.Left, Me.ClientRectangle.Top, Me.Width - 1, Me.Height - 1)
+            End Using
             g.Dispose()
         End If
     End Sub
@@ -72,6 +74,8 @@ Public Class WebBox
     End Sub
 
     Private Sub WebBrowser1_NewWindow(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles WebBrowser1.NewWindow
+        ' The browser's own new window never opens: the link goes to WebAct or to OpenUrl.
+        e.Cancel = True
         Try
             Dim re As String = sender.Document.ActiveElement.GetAttribute("href")
             If newWindow = False Then
@@ -79,18 +83,18 @@ Public Class WebBox
                 Exit Sub
             End If
             ' The link is lowercased before the prefix test, so the match ignores case and the
-            ' action text passed to WebAct is lowercase.
+            ' action text passed to WebAct is lowercase. OpenUrl gets the link as it was written.
             Dim act As String = LCase("http://ShowAct=")
+            Dim link As String = re
             re = LCase(re)
             If Microsoft.VisualBasic.Left(re, Len(act)) = act Then
                 RaiseEvent WebAct(re.Replace(act, ""))
             Else
-                Dim ou As New OpenUrl(re)
+                Dim ou As New OpenUrl(link)
                 ' OpenUrl runs on its own thread, so this handler does not wait for it.
                 Dim thu As New Thread(AddressOf ou.OpenUrl)
                 thu.Start()
             End If
-            e.Cancel = True
         Catch ex As Exception
         End Try
     End Sub

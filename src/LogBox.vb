@@ -38,7 +38,7 @@ Public Class LogBox
     Private Sub LoginOk()
         Try
             Password = MD5Y(Password, 32)
-            Dim web As String = "http://portal.example/api/login.asp?action=login&userid=" + UserId + "&password=" + Password
+            Dim web As String = "http://portal.example/api/login.asp?action=login&userid=" + Uri.EscapeDataString(UserId) + "&password=" + Password
             Dim GS As New GetSource(web)
             AddHandler GS.MyEvents, New GetSource.MyEventsEventHandler(AddressOf getCode_MyEvents)
             Dim t As New System.Threading.Thread(AddressOf GS.GetAll)
@@ -50,7 +50,7 @@ Public Class LogBox
 
     Private Sub getCode_MyEvents(ByVal re As String)
         If re = "VIPERR" Then
-            RaiseEvent BtnACt("Vip", "http://portal.example/vip.asp?userid=" + UserId + "&password=" + Password)
+            RaiseEvent BtnACt("Vip", "http://portal.example/vip.asp?userid=" + Uri.EscapeDataString(UserId) + "&password=" + Password)
 
         Else
             RaiseEvent BtnACt("Login", re)
@@ -58,7 +58,7 @@ Public Class LogBox
     End Sub
     Private Sub getSession_MyEvents(ByVal re As String)
         If re <> "" Then
-            Dim act As String = Strings.Left(re, InStr(re, "|") - 1)
+            Dim act As String = Split(re, "|")(0)
             _Userid = re.Replace(act + "|", "")
             _UserPass = UserId
 
@@ -126,7 +126,9 @@ Public Class LogBox
         Dim _borderColor As Color = Color.FromArgb(CType(CType(221, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(221, Byte), Integer))
         Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromHwnd(Panel1.Handle)
 
-        g.DrawRectangle(New System.Drawing.Pen(_borderColor, 1), Panel1.ClientRectangle.Left, Panel1.ClientRectangle.Top, Panel1.Width - 1, Panel1.Height - 1)
+        Using p As New System.Drawing.Pen(_borderColor, 1)
+            g.DrawRectangle(p, Panel1.ClientRectangle.Left, Panel1.ClientRectangle.Top, Panel1.Width - 1, Panel1.Height - 1)
+        End Using
         g.Dispose()
     End Sub
 End Class

@@ -48,6 +48,15 @@ Public Class LogBoxTests
     End Sub
 
     <Fact>
+    Public Sub SessionReplyWithoutSeparatorRaisesNothing()
+        Dim answer = GetType(Ctrls.LogBox).GetMethod("getSession_MyEvents", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        answer.Invoke(Box, {"会话已过期"})
+        Assert.Empty(Acts)
+        answer.Invoke(Box, {"Login|qq1"})
+        Assert.Equal({"Login VIPOK"}, Acts)
+    End Sub
+
+    <Fact>
     Public Sub GetSourceGivesEmptyTextWhenTheRequestFails()
         Dim got As String = Nothing
         Dim gs As New Ctrls.GetSource("http://portal.example/api/none.asp")

@@ -82,7 +82,9 @@ Public Class VirListView
             MyBase.WndProc(m)
             If m.Msg = 15 Then
                 Dim g As Graphics = Graphics.FromHwnd(Me.Handle)
-                g.DrawRectangle(New Pen(Me.BorderColor, 1), Me.ClientRectangle.Left, Me.ClientRectangle.Top, Me.Width - 1, Me.Height - 1)
+                Using p As New Pen(Me.BorderColor, 1)
+                    g.DrawRectangle(p, Me.ClientRectangle.Left, Me.ClientRectangle.Top, Me.Width - 1, Me.Height - 1)
+                End Using
                 g.Dispose()
             End If
         Catch ex As Exception
@@ -184,10 +186,12 @@ Public Class VirListView
                 Dim li1 As New ListViewItem(NoRegLi.Count)
                 NoRegLi.Remove(items(id))
                 NoRegLi.Add(items(id))
+                RegLi.Remove(items(id))
             Else
                 Dim li1 As New ListViewItem(RegLi.Count)
                 RegLi.Remove(items(id))
                 RegLi.Add(items(id))
+                NoRegLi.Remove(items(id))
             End If
             TopMenu1.ValLi = items.Count & "|" & NoRegLi.Count & "|" & RegLi.Count
             ReList()
@@ -262,7 +266,7 @@ Public Class VirListView
             Dim myFont As New Font("", Me.Font.Size)
             Dim myF As SizeF = gp.MeasureString(str, myFont)
             Dim mydnged As Integer = myF.Width
-            gp.Dispose()
+            gp.Dispose() : myFont.Dispose() : bp.Dispose()
             Return mydnged
         Catch e As Exception
             Return 0
@@ -389,8 +393,11 @@ Public Class VirListView
                 LCS.Order = SortOrder.Ascending
             End If
 
-            ' Perform the sort with these new sort options.
-            ListViewNF1.Sort()
+            ' A virtual list cannot sort itself: sort the rows it reads, then repaint them.
+            items.Sort(AddressOf LCS.Compare)
+            NoRegLi.Sort(AddressOf LCS.Compare)
+            RegLi.Sort(AddressOf LCS.Compare)
+            ListViewNF1.Invalidate()
         Catch ex As Exception
             Exit Sub
         End Try

@@ -6,7 +6,7 @@ Public Class ListTests
     Private Const Tit As String = "No,30|Domain,80|Reg,80|Up,80|Over,80|Status,40|Str,60|Del,100"
 
     Private Shared Function Texts(ByVal lv As ListView, ByVal col As Integer) As String()
-        Return lv.Items.Cast(Of ListViewItem).Select(Function(l) l.SubItems(col).Text).ToArray
+        Return Enumerable.Range(0, lv.Items.Count).Select(Function(i) lv.Items(i).SubItems(col).Text).ToArray
     End Function
     Private Shared Sub ClickRow(ByVal lv As ListView, ByVal row As Integer, ByVal x As Integer)
         Click(lv, x, lv.GetItemRect(row).Top + 4)
@@ -92,6 +92,9 @@ Public Class ListTests
         v.EditListView("z.com", "3=未被注册")
         Pump(300)
         Assert.Equal("可以注册(1)", v.TopMenu1.Label2.Text)
+        v.EditListView("b.com", "3=已被注册")
+        Assert.True(WaitFor(Function() v.TopMenu1.Label3.Text = "无法注册(2)"))
+        Assert.Equal("可以注册(0)", v.TopMenu1.Label2.Text)
         ClickRow(v.ListViewNF1, 2, 50)
         Assert.Equal("b.com=b.com", got)
         f.Close()
@@ -115,6 +118,22 @@ Public Class ListTests
         Assert.Equal(0, v.ListViewNF1.VirtualListSize)
         Click(v.TopMenu1.Label1, 20, 10)
         Assert.Equal(3, v.ListViewNF1.VirtualListSize)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub VirListViewSortsByColumnClick()
+        Dim f As Form = Nothing
+        Dim v As Ctrls.VirListView = NewVir(False, f)
+        Dim got As String = Nothing
+        AddHandler v.ItemSelect, Sub(d, s) got = d
+        Dim lv As ListView = v.ListViewNF1
+        Click(lv, 60, lv.GetItemRect(0).Top - 8)
+        Assert.Equal({"a.com", "b.com", "c.com"}, Texts(lv, 1))
+        Click(lv, 60, lv.GetItemRect(0).Top - 8)
+        Assert.Equal({"c.com", "b.com", "a.com"}, Texts(lv, 1))
+        ClickRow(lv, 2, 130)
+        Assert.Equal("a.com", got)
         f.Close()
     End Sub
 

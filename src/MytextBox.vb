@@ -110,13 +110,15 @@ Public Class MytextBox
             Dim MyPic As New Bitmap(Me.Width, Me.Height, Imaging.PixelFormat.Format32bppArgb)
             Dim MyG As Graphics = Graphics.FromImage(MyPic)
             MyG.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-            MyG.DrawRectangle(New Pen(BorderColor), 0, 0, Me.Width - 1, Me.Height - 1)
+            Using p As New Pen(BorderColor)
+                MyG.DrawRectangle(p, 0, 0, Me.Width - 1, Me.Height - 1)
+            End Using
             Dim bIcoWidth, bIcoHeight, TbWidth, TbHeight As Integer
             TbWidth = Me.Width
             TbHeight = Me.Height
-            bIcoWidth = Me.bIco.Width
-            bIcoHeight = Me.bIco.Height
             If ShowIco Then
+                bIcoWidth = Me.bIco.Width
+                bIcoHeight = Me.bIco.Height
                 Dim bgRect As Rectangle = New Rectangle(0, 0, bIcoWidth, bIcoHeight)
                 Dim moRect As Rectangle = New Rectangle(5, 5, TbHeight - 10, TbHeight - 10)
                 MyG.DrawImage(bIco, moRect, bgRect, GraphicsUnit.Pixel)
@@ -129,6 +131,7 @@ Public Class MytextBox
             End If
 
             MyG.Dispose()
+            If Me.BackgroundImage IsNot Nothing Then Me.BackgroundImage.Dispose()
             Me.BackgroundImage = MyPic
         Catch ex As Exception
             ex = Nothing

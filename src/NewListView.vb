@@ -45,7 +45,9 @@ Public Class NewListView
             Dim g As Graphics = Graphics.FromHwnd(Me.Handle)
             ' Width - 1 and Height - 1 keep the right and bottom edges of the 1 px rectangle
             ' inside the client area.
-            g.DrawRectangle(New Pen(BorderColor, 1), Me.ClientRectangle.Left, Me.ClientRectangle.Top, Me.Width - 1, Me.Height - 1)
+            Using p As New Pen(BorderColor, 1)
+                g.DrawRectangle(p, Me.ClientRectangle.Left, Me.ClientRectangle.Top, Me.Width - 1, Me.Height - 1)
+            End Using
             g.Dispose()
         End If
     End Sub

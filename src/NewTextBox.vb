@@ -37,8 +37,11 @@ Public Class NewTextBox
             Dim bmp As Bitmap = New Bitmap(Me.Width, Me.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
             Dim gh = Graphics.FromImage(bmp)
             gh.SmoothingMode = SmoothingMode.HighQuality
-            gh.DrawRectangle(New Pen(Color.FromArgb(221, 221, 221)), 0, 0, Width - 1, Height - 1)
+            Using p As New Pen(Color.FromArgb(221, 221, 221))
+                gh.DrawRectangle(p, 0, 0, Width - 1, Height - 1)
+            End Using
             gh.Dispose()
+            If Me.BackgroundImage IsNot Nothing Then Me.BackgroundImage.Dispose()
             Me.BackgroundImage = bmp
         Catch ex As Exception
             ex = Nothing

@@ -34,7 +34,7 @@ Public Class SplitLine
             g.DrawImage(InImg, OutputRectangle, InputRectangle, GraphicsUnit.Pixel)
             '写标题
             Dim fBrush As SolidBrush = New SolidBrush(Color.Black)
-            Dim strFont As Font = New Font(Me.Font.Style, 8)
+            Dim strFont As Font = New Font(Me.Font.FontFamily, 8, Me.Font.Style)
             Dim StrFormat As StringFormat = New StringFormat
             StrFormat.Alignment = StringAlignment.Near
             StrFormat.LineAlignment = StringAlignment.Center
@@ -45,8 +45,10 @@ Public Class SplitLine
                 g.DrawString(MyLabelT, strFont, fBrush, New RectangleF(0, 0, nWidth - nHeight, nHeight - InImg.Height), StrFormat)
             End If
 
+            If Me.BackgroundImage IsNot Nothing Then Me.BackgroundImage.Dispose()
             Me.BackgroundImage = bmp
             g.Dispose()
+            InImg.Dispose() : fBrush.Dispose() : strFont.Dispose() : StrFormat.Dispose()
         Catch ex As Exception
 
         End Try

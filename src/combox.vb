@@ -63,6 +63,7 @@ Public Class ComBox
         Dim arr As Array = Split(StrList, ",")
         LabNum = UBound(arr)
         MaxHeight = MinHeight + (LabNum + 1) * LiHeight
+        For Each old As CmLi In LabArr : old.Dispose() : Next
         LabArr.Clear() : Me.Controls.Clear()
         For i = 0 To LabNum
             Dim cli As New CmLi
@@ -92,8 +93,10 @@ Public Class ComBox
             MaxLocX = Me.Width : MaxLocY = Me.Height
             Dim bitmap As New Bitmap(MaxLocX, MaxLocY, Imaging.PixelFormat.Format32bppArgb)
             Dim gp As Graphics = Graphics.FromImage(bitmap)
-            gp.FillRectangle(New SolidBrush(Color.FromArgb(255, 255, 255)), 0, 0, MaxLocX, MaxLocY)
-            gp.DrawRectangle(New Pen(Color.FromArgb(219, 219, 219)), 0, 0, MaxLocX - 1, MaxLocY - 1)
+            Using b As New SolidBrush(Color.FromArgb(255, 255, 255)), p As New Pen(Color.FromArgb(219, 219, 219))
+                gp.FillRectangle(b, 0, 0, MaxLocX, MaxLocY)
+                gp.DrawRectangle(p, 0, 0, MaxLocX - 1, MaxLocY - 1)
+            End Using
             Dim w As Integer = bIco.Width, h As Integer = bIco.Height
             Dim Srect, Drect As Rectangle
             ' The icon is scaled to 22 pixels high, keeping its aspect ratio, and never enlarged.
@@ -114,13 +117,15 @@ Public Class ComBox
             Dim sb As New SolidBrush(Color.Black)
 
             Dim myFt As Font
-            myFt = New Font(Me.Font.Style, 8)
+            myFt = New Font(Me.Font.FontFamily, 8, Me.Font.Style)
             Dim strFormat As New StringFormat()
             strFormat.Alignment = StringAlignment.Center
             strFormat.LineAlignment = StringAlignment.Center
             If SelStr = "" Then SelStr = "按钮"
             Dim TxtLen As Integer = Len(SelStr) * 14
             gp.DrawString(SelStr, myFt, sb, New RectangleF(18, 5, MaxLocX - 24, 24), strFormat)
+            sb.Dispose() : myFt.Dispose() : strFormat.Dispose() : bIco2.Dispose() : gp.Dispose()
+            If Me.BackgroundImage IsNot Nothing Then Me.BackgroundImage.Dispose()
             Me.BackgroundImage = bitmap
         Catch ex As Exception
         End Try

@@ -98,7 +98,7 @@ Public Class newBtn
             MyG.DrawImage(bIco, moRect, bgRect, GraphicsUnit.Pixel)
             'texto
             Dim myBrush As New SolidBrush(Color.Black)
-            Dim myFont As Font = New Font(CStr(Me.Font.Style), 8)
+            Dim myFont As Font = New Font(Me.Font.FontFamily, 8, Me.Font.Style)
             Dim sf As New StringFormat
             sf.Alignment = StringAlignment.Center
             sf.LineAlignment = StringAlignment.Center
@@ -111,8 +111,10 @@ Public Class newBtn
             ' The caption box starts at h - 12, just right of the icon, and is w - h wide. For h =
             ' 40, x is 28.
             MyG.DrawString(Me.MyLabelT, myFont, myBrush, New RectangleF((12 + h - 24), 1, w - h, h), sf)
+            If Me.BackgroundImage IsNot Nothing Then Me.BackgroundImage.Dispose()
             Me.BackgroundImage = MyPic
             MyG.Dispose()
+            myBrush.Dispose() : myFont.Dispose() : sf.Dispose() : bg.Dispose()
         Catch ex As Exception
 
         End Try

@@ -150,23 +150,23 @@ Public Class CmLi
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub myButton_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub CmLi_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         MouseEvt = 2 : DrawLabel()
     End Sub
     ''' <summary>
     ''' MouseHover fires only after the pointer rests, so hover shading appears with a delay.
     ''' </summary>
-    Private Sub myButton_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseHover
+    Private Sub CmLi_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseHover
         MouseEvt = 1 : DrawLabel()
     End Sub
-    Private Sub myButton_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles Me.MouseLeave
+    Private Sub CmLi_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles Me.MouseLeave
         MouseEvt = 0 : DrawLabel()
     End Sub
-    Private Sub myButton_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+    Private Sub CmLi_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         MouseEvt = 0 : DrawLabel()
         RaiseEvent MyEvents(MyLabelT)
     End Sub
-    Private Sub myButton_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub CmLi_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         DrawLabel()
     End Sub
 End Class

@@ -1,7 +1,7 @@
 Public Class MenuLI
 
 
-    Private Sub newBtn_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub MenuLI_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
     End Sub
 
@@ -61,7 +61,7 @@ Public Class MenuLI
             Login = value
         End Set
     End Property
-    Private Sub newBtn_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub MenuLI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         DrawLabel()
 
     End Sub
@@ -113,15 +113,15 @@ Public Class MenuLI
         End Try
     End Sub
 
-    Private Sub newBtn_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub MenuLI_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         PicArae = 2
         DrawLabel()
     End Sub
-    Private Sub newBtn_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseHover
+    Private Sub MenuLI_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseHover
         PicArae = 1
         DrawLabel()
     End Sub
-    Private Sub newBtn_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
+    Private Sub MenuLI_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
         If IsSel Then
             PicArae = 2
         Else
@@ -129,7 +129,7 @@ Public Class MenuLI
         End If
         DrawLabel()
     End Sub
-    Private Sub newBtn_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+    Private Sub MenuLI_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         If Not Login Then
             MsgBox("请登录后操作")
             Exit Sub

@@ -112,7 +112,7 @@ Public Class MyComo
     End Sub
 #End Region
     '点击改变大小无效
-    Private Sub GroupBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Click
+    Private Sub MyComo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Click
         ' Clicking the control itself collapses it at 154 or more, otherwise expands it.
         If Me.Height >= 154 Then
             Me.Height = 33

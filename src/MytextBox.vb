@@ -91,7 +91,7 @@ Public Class MytextBox
 #End Region
 
 #Region "判断获得焦点时要不要消除默认文字"
-    Private Sub MytextBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NowTb.GotFocus
+    Private Sub NowTb_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NowTb.GotFocus
         ' The placeholder is recognized only by equality, so text typed identical to it is also
         ' cleared on focus.
         If NowTb.Text = DeText Then
@@ -149,7 +149,7 @@ Public Class MytextBox
 #End Region
 
 #Region "失去焦点恢复默认值"
-    Private Sub MytextBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NowTb.LostFocus
+    Private Sub NowTb_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NowTb.LostFocus
         If NowTb.Text = "" Then
             NowTb.Text = DeText
         End If
@@ -172,7 +172,7 @@ Public Class MytextBox
 #End Region
 
 #Region "当值改变时"
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NowTb.TextChanged
+    Private Sub NowTb_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NowTb.TextChanged
         ' The _text setter writes the same value back into NowTb.
         _text = NowTb.Text
         ReTb()

@@ -94,7 +94,7 @@ Public Class NewListView
     ''' Rows with fewer than eight subitems fall into the Catch, which fills only Dname and Beian
     ''' from subitems 1 and 2.
     ''' </summary>
-    Private Sub ListViewNF2_ItemSelect(id As Integer, str As String) Handles ListViewNF1.ItemSelect
+    Private Sub ListViewNF1_ItemSelect(id As Integer, str As String) Handles ListViewNF1.ItemSelect
         Dim s As String = ListViewNF1.SelectedItems.Item(0).SubItems.Item(1).Text
         Dim str0 As String = str
         Dim di As DoInfo = New DoInfo(s)

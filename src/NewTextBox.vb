@@ -20,7 +20,7 @@ Public Class NewTextBox
     ''' <summary>
     ''' The inner box is inset 5 px so the border drawn into the background image shows around it.
     ''' </summary>
-    Private Sub MytextBox_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub NewTextBox_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         DrawBg()
         TextBox1.Top = 5
         TextBox1.Width = Width - 10
@@ -48,7 +48,7 @@ Public Class NewTextBox
         End Try
 
     End Sub
-    Private Sub MytextBox_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
+    Private Sub NewTextBox_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
         DrawBg()
     End Sub
     Private Sub TextBox1_GotFocus(sender As Object, e As EventArgs) Handles TextBox1.GotFocus

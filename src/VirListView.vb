@@ -404,7 +404,7 @@ Public Class VirListView
         
     End Sub
 
-    Private Sub ListViewNF2_ItemSelect(ByVal id As Integer, ByVal str As String) Handles ListViewNF1.ItemSelect
+    Private Sub ListViewNF1_ItemSelect(ByVal id As Integer, ByVal str As String) Handles ListViewNF1.ItemSelect
         Try
             Dim dIni As String
             Dim re As String

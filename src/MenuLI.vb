@@ -5,7 +5,7 @@ Public Class MenuLI
 
     End Sub
 
-    Private PicArae As Integer = 0
+    Private PicArea As Integer = 0
     Private ThDraw As System.Threading.Thread
     Private bIco As Image = My.Resources.MainIco
     Public Property _bIco As Image
@@ -35,9 +35,9 @@ Public Class MenuLI
         Set(ByVal Value As Boolean)
             IsSel = Value
             If IsSel Then
-                PicArae = 2
+                PicArea = 2
             Else
-                PicArae = 0
+                PicArea = 0
             End If
             DrawLabel()
         End Set
@@ -73,26 +73,26 @@ Public Class MenuLI
             Dim m_bmp As New System.Drawing.Bitmap(lx, ly, Imaging.PixelFormat.Format32bppArgb)
             Dim g As Graphics = Graphics.FromImage(m_bmp)
 
-            Dim TopY As Integer = PicArae * 61
-            Dim PYD As New Rectangle(0, TopY, 6, 6)
-            Dim sDC As New Rectangle(0, 0, lx, 6)
-            g.DrawImage(MenuImg, sDC, PYD, GraphicsUnit.Pixel)
-            PYD = New Rectangle(6, TopY + 6, 6, 6)
-            sDC = New Rectangle(0, 6, lx, ly - 12)
-            g.DrawImage(MenuImg, sDC, PYD, GraphicsUnit.Pixel)
-            PYD = New Rectangle(55, TopY + 55, 6, 6)
-            sDC = New Rectangle(0, ly - 6, lx, 6)
-            g.DrawImage(MenuImg, sDC, PYD, GraphicsUnit.Pixel)
+            Dim TopY As Integer = PicArea * 61
+            Dim Srect As New Rectangle(0, TopY, 6, 6)
+            Dim Drect As New Rectangle(0, 0, lx, 6)
+            g.DrawImage(MenuImg, Drect, Srect, GraphicsUnit.Pixel)
+            Srect = New Rectangle(6, TopY + 6, 6, 6)
+            Drect = New Rectangle(0, 6, lx, ly - 12)
+            g.DrawImage(MenuImg, Drect, Srect, GraphicsUnit.Pixel)
+            Srect = New Rectangle(55, TopY + 55, 6, 6)
+            Drect = New Rectangle(0, ly - 6, lx, 6)
+            g.DrawImage(MenuImg, Drect, Srect, GraphicsUnit.Pixel)
             Dim IcoW As Integer = bIco.Width
             Dim IcoH As Integer = bIco.Height
             Dim DX As Integer = Font.SizeInPoints * 1.5
-            PYD = New Rectangle(0, 0, IcoW, IcoH)
-            sDC = New Rectangle((ly - DX) / 2, (ly - DX) / 2, DX, DX)
-            g.DrawImage(bIco, sDC, PYD, GraphicsUnit.Pixel)
-            If PicArae = 2 Then
-                PYD = New Rectangle(238, 145, 8, 16)
-                sDC = New Rectangle(lx - 8, ly / 2 - 8, 8, 16)
-                g.DrawImage(MenuImg, sDC, PYD, GraphicsUnit.Pixel)
+            Srect = New Rectangle(0, 0, IcoW, IcoH)
+            Drect = New Rectangle((ly - DX) / 2, (ly - DX) / 2, DX, DX)
+            g.DrawImage(bIco, Drect, Srect, GraphicsUnit.Pixel)
+            If PicArea = 2 Then
+                Srect = New Rectangle(238, 145, 8, 16)
+                Drect = New Rectangle(lx - 8, ly / 2 - 8, 8, 16)
+                g.DrawImage(MenuImg, Drect, Srect, GraphicsUnit.Pixel)
             End If
             Dim sbrush As SolidBrush = New SolidBrush(Color.Black)
             Dim f As Font = New Font(Font.FontFamily, Font.Size)
@@ -114,18 +114,18 @@ Public Class MenuLI
     End Sub
 
     Private Sub MenuLI_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
-        PicArae = 2
+        PicArea = 2
         DrawLabel()
     End Sub
     Private Sub MenuLI_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseHover
-        PicArae = 1
+        PicArea = 1
         DrawLabel()
     End Sub
     Private Sub MenuLI_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
         If IsSel Then
-            PicArae = 2
+            PicArea = 2
         Else
-            PicArae = 0
+            PicArea = 0
         End If
         DrawLabel()
     End Sub
@@ -135,9 +135,9 @@ Public Class MenuLI
             Exit Sub
         End If
         If IsSel Then
-            PicArae = 2
+            PicArea = 2
         Else
-            PicArae = 1
+            PicArea = 1
         End If
         sFrm.Show()
         sFrm.ShowInTaskbar = True

@@ -121,7 +121,7 @@ Public Class MyComo
         End If
     End Sub
 
-    Private Sub Lost_Fouse()
+    Private Sub Lost_Focus()
             Me.Height = 33
 
     End Sub

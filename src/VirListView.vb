@@ -15,7 +15,7 @@ Public Class VirListView
     Dim items As New List(Of ListViewItem)
     Dim RegLi As New List(Of ListViewItem)
     Dim NoRegLi As New List(Of ListViewItem)
-    Dim NomalItems As New List(Of ListViewItem)
+    Dim SaveItems As New List(Of ListViewItem)
     Public Property ProVal As String
     Dim LiId As Integer = 2
     Dim SoftBuy As Boolean = False
@@ -265,9 +265,9 @@ Public Class VirListView
             gp = Graphics.FromImage(bp)
             Dim myFont As New Font("", Me.Font.Size)
             Dim myF As SizeF = gp.MeasureString(str, myFont)
-            Dim mydnged As Integer = myF.Width
+            Dim textWidth As Integer = myF.Width
             gp.Dispose() : myFont.Dispose() : bp.Dispose()
-            Return mydnged
+            Return textWidth
         Catch e As Exception
             Return 0
         End Try
@@ -331,18 +331,18 @@ Public Class VirListView
                 Dim tStr As String = "全部"
                 Select Case NowAct
                     Case "ALL"
-                        NomalItems = items
+                        SaveItems = items
                         tStr = "全部"
                     Case "NoReg"
-                        NomalItems = NoRegLi
+                        SaveItems = NoRegLi
                         tStr = "可以注册"
                     Case "Reg"
-                        NomalItems = RegLi
+                        SaveItems = RegLi
                         tStr = "无法注册"
                     Case Else
-                        NomalItems = items
+                        SaveItems = items
                 End Select
-                Dim Save As New DoLib.Mysave((tit & "-" & tStr), NomalItems)
+                Dim Save As New DoLib.Mysave((tit & "-" & tStr), SaveItems)
                 AddHandler Save.ReSaveStr, AddressOf Save_ReSaveStr
                 Dim thread1 As New Thread(AddressOf Save.SaveList)
                 thread1.Start()

@@ -6,7 +6,7 @@ Imports System.Drawing.Drawing2D
 ''' </summary>
 Public Class newBtn
 #Region "字段定义"
-    Dim PicArae As Integer = 0
+    Dim PicArea As Integer = 0
     Dim ThDraw As System.Threading.Thread
     Private bIco As Image = My.Resources.MainIco
     Dim MyLabelT As String = "我的按钮"
@@ -45,10 +45,10 @@ Public Class newBtn
             h = Me.Height
             Dim MyPic As New Bitmap(w, h, Imaging.PixelFormat.Format32bppArgb)
             Dim MyG As Graphics = Graphics.FromImage(MyPic)
-            ' PicArae picks a state row in buttonUI. Each row is 36 px tall (6 top, 24 middle, 6
+            ' PicArea picks a state row in buttonUI. Each row is 36 px tall (6 top, 24 middle, 6
             ' bottom). 0 is normal, 1 is hover or released, 2 is pressed, so pressed reads rows
             ' starting at y 72.
-            Dim TopT As Integer = PicArae * 36
+            Dim TopT As Integer = PicArea * 36
             ' Nine-slice copy: the corners keep a fixed size and the edges stretch. The 6 px left
             ' column, the middle stretched to w - 14 and the 8 px right column at w - 8 add up to
             ' w. For w = 100, the middle is 86 wide and the right column starts at 92.
@@ -123,23 +123,23 @@ Public Class newBtn
 #Region "鼠标状态"
     '点击
     Private Sub newBtn_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
-        PicArae = 2
+        PicArea = 2
         DrawLabel()
     End Sub
     '进入
     Private Sub newBtn_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.MouseHover
-        PicArae = 1
+        PicArea = 1
         DrawLabel()
     End Sub
     '离开
     Private Sub newBtn_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
-        PicArae = 0
+        PicArea = 0
         DrawLabel()
     End Sub
     '释放
     Private Sub newBtn_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         ' Releasing the button shows the hover row (1), not the normal row.
-        PicArae = 1
+        PicArea = 1
         DrawLabel()
     End Sub
 #End Region

@@ -140,7 +140,6 @@ Public Class CmLi
             strFormat.Trimming = StringTrimming.EllipsisCharacter
             ' The default is written back into MyLabelT, so the getter and MyEvents report it too.
             If MyLabelT = "" Then MyLabelT = "按钮"
-            Dim TxtLen As Integer = Len(MyLabelT) * 14
             ' The text box starts at 18+(H-24) and is W-H wide. For 150x30 that gives left 24 and
             ' width 120.
             gp.DrawString(MyLabelT, myFt, sb, New RectangleF(18 + (MaxLocY - 24), 2, MaxLocX - MaxLocY, MaxLocY), strFormat)

@@ -123,7 +123,7 @@ Public Class LogBox
     End Sub
 
     Private Sub Panel1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
-        Dim _borderColor As Color = Color.FromArgb(CType(CType(221, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(221, Byte), Integer))
+        Dim _borderColor As Color = Color.FromArgb(221, 221, 221)
         Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromHwnd(Panel1.Handle)
 
         Using p As New System.Drawing.Pen(_borderColor, 1)

@@ -99,8 +99,6 @@ Public Class MenuLI
             Dim drawFormat As StringFormat = New StringFormat()
             drawFormat.LineAlignment = (StringAlignment.Center)
             If MyLabelT = "" Then MyLabelT = "按钮"
-            Dim ir As Integer
-            ir = Len(MyLabelT) * 14
 
             g.DrawString(MyLabelT, f, sbrush, New RectangleF(ly, 0, lx - ly * 3 / 2, ly), drawFormat)
             If Me.BackgroundImage IsNot Nothing Then Me.BackgroundImage.Dispose()

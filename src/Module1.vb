@@ -2,7 +2,7 @@ Module Module1
 
     Public Function NowToStr()
 
-        NowToStr = Format(Now(), "yyyyMMddHHmmssffff").ToString
+        NowToStr = Format(Now(), "yyyyMMddHHmmssffff")
     End Function
     '哈希加密算法  哈希加密算法是一单向算法，加密后的数据无法被解密，只能查找到和给定哈希值相同的哈希值。
     Public Function MD5Y(ByVal strSource As String, ByVal Code As Int16) As String

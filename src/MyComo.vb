@@ -103,7 +103,7 @@ Public Class MyComo
         Dim forItem As Integer = 0
         Do While forItem < MoDoList.CheckedItems.Count
             Application.DoEvents()
-            NowDoList &= "," & Trim(Strings.Left(CType(MoDoList.CheckedItems.Item(forItem).ToString, String), 8))
+            NowDoList &= "," & Trim(Strings.Left(MoDoList.CheckedItems.Item(forItem).ToString, 8))
             forItem += 1
         Loop
         NowDoList = Mid(NowDoList, 2)

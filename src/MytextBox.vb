@@ -113,8 +113,7 @@ Public Class MytextBox
             Using p As New Pen(BorderColor)
                 MyG.DrawRectangle(p, 0, 0, Me.Width - 1, Me.Height - 1)
             End Using
-            Dim bIcoWidth, bIcoHeight, TbWidth, TbHeight As Integer
-            TbWidth = Me.Width
+            Dim bIcoWidth, bIcoHeight, TbHeight As Integer
             TbHeight = Me.Height
             If ShowIco Then
                 bIcoWidth = Me.bIco.Width

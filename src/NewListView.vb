@@ -96,7 +96,6 @@ Public Class NewListView
     ''' </summary>
     Private Sub ListViewNF1_ItemSelect(id As Integer, str As String) Handles ListViewNF1.ItemSelect
         Dim s As String = ListViewNF1.SelectedItems.Item(0).SubItems.Item(1).Text
-        Dim str0 As String = str
         Dim di As DoInfo = New DoInfo(s)
         With di
             Try
@@ -123,7 +122,7 @@ Public Class NewListView
         AddHandler newSle.RunOver, AddressOf ReAct_RunOver
         Dim newTh As New Threading.Thread(AddressOf newSle.Run)
         newTh.Start()
-        RaiseEvent ItemSelect(di, str0)
+        RaiseEvent ItemSelect(di, str)
     End Sub
     Private Sub ReAct_RunOver(t As Integer)
         SelAct = ""
@@ -140,7 +139,7 @@ Public Class NewListView
     Public Function GetCheck() As ArrayList
         GetCheck = New ArrayList
         For Each l As ListViewItem In ListViewNF1.CheckedItems
-            GetCheck.Add(l.SubItems.Item(1).Text.ToString)
+            GetCheck.Add(l.SubItems.Item(1).Text)
         Next
     End Function
     Public Sub clear()

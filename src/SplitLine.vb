@@ -39,7 +39,6 @@ Public Class SplitLine
             StrFormat.Alignment = StringAlignment.Near
             StrFormat.LineAlignment = StringAlignment.Center
             If Not MyLabelT = "" Then
-                Dim nlen As Integer = Len(MyLabelT) * 14
                 ' The title area stops nHeight short of the right edge and above the strip, e.g.
                 ' 200x30 with a 4 px strip gives a 170x26 box.
                 g.DrawString(MyLabelT, strFont, fBrush, New RectangleF(0, 0, nWidth - nHeight, nHeight - InImg.Height), StrFormat)

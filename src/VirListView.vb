@@ -183,12 +183,10 @@ Public Class VirListView
             ReWidth(items(id))
            
             If InStr(IdVal, "未被注册") Then
-                Dim li1 As New ListViewItem(NoRegLi.Count)
                 NoRegLi.Remove(items(id))
                 NoRegLi.Add(items(id))
                 RegLi.Remove(items(id))
             Else
-                Dim li1 As New ListViewItem(RegLi.Count)
                 RegLi.Remove(items(id))
                 RegLi.Add(items(id))
                 NoRegLi.Remove(items(id))

@@ -84,7 +84,7 @@ Public Class WebBox
             End If
             ' The link is lowercased before the prefix test, so the match ignores case and the
             ' action text passed to WebAct is lowercase. OpenUrl gets the link as it was written.
-            Dim act As String = LCase("http://ShowAct=")
+            Dim act As String = "http://showact="
             Dim link As String = re
             re = LCase(re)
             If Microsoft.VisualBasic.Left(re, Len(act)) = act Then

@@ -122,7 +122,6 @@ Public Class ComBox
             strFormat.Alignment = StringAlignment.Center
             strFormat.LineAlignment = StringAlignment.Center
             If SelStr = "" Then SelStr = "按钮"
-            Dim TxtLen As Integer = Len(SelStr) * 14
             gp.DrawString(SelStr, myFt, sb, New RectangleF(18, 5, MaxLocX - 24, 24), strFormat)
             sb.Dispose() : myFt.Dispose() : strFormat.Dispose() : bIco2.Dispose() : gp.Dispose()
             If Me.BackgroundImage IsNot Nothing Then Me.BackgroundImage.Dispose()

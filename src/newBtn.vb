@@ -107,7 +107,6 @@ Public Class newBtn
             If Me.MyLabelT = "" Then
                 Me.MyLabelT = "按钮"
             End If
-            Dim TbWidth As Integer = Len(Me.MyLabelT) * 14
             ' The caption box starts at h - 12, just right of the icon, and is w - h wide. For h =
             ' 40, x is 28.
             MyG.DrawString(Me.MyLabelT, myFont, myBrush, New RectangleF((12 + h - 24), 1, w - h, h), sf)

@@ -71,7 +71,7 @@ Public Class ComBox
             With cli
                 .Width = LabWidth - 2
                 ' Items stack below the header row, so item 2 sits at top 96.
-                .Height = 32 : .Left = 1 : .Top = MinHeight + 32 * i
+                .Height = LiHeight : .Left = 1 : .Top = MinHeight + LiHeight * i
                 ._MyLabelT = arr(i)
                 ._bIco = bIco
                 AddHandler cli.MyEvents, AddressOf Me.Cli_MyEvents

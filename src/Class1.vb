@@ -1,5 +1,5 @@
 ''' <summary>
-''' Holds no members; both controls in this library share its namespace.
+''' Holds no members; the library's controls share its namespace.
 ''' </summary>
 Public Class Class1
 
